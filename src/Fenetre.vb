@@ -11,7 +11,9 @@ Public Class Fenetre
     Dim comPort As New System.IO.Ports.SerialPort()
     Dim ThreadShoot As Thread
 
-    Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Long)
+    Public Shared Sub Sleep(ByVal dwMilliseconds As Long)
+        Thread.Sleep(dwMilliseconds)
+    End Sub
 
     ' controle séquence
     Dim m_nombreposes As Integer

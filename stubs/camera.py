@@ -19,22 +19,22 @@ poll = select.poll()
 poll.register(master, select.POLLIN)
 
 
-def is_open():
-    events = poll.poll(0)
-    hung_up = bool(events and events[0][1] & select.POLLHUP)
-    if events and events[0][1] & select.POLLIN and not hung_up:
+def is_open(timeout):
+    """Waits up to timeout ms (None: no limit) for a hang-up or data, and drops the data."""
+    for _, events in poll.poll(timeout):
+        if events & select.POLLHUP:
+            return False
         os.read(master, 4096)
-    return not hung_up
+    return True
 
 
 try:
     while True:
-        if not is_open():
+        while not is_open(0):
             time.sleep(0.001)
-            continue
         opened = datetime.datetime.now()
-        while is_open():
-            time.sleep(0.001)
+        while is_open(None):
+            pass
         closed = datetime.datetime.now()
         line = 'exposure opened %s closed %s lasted %d ms' % (
             opened.strftime('%H:%M:%S.%f')[:-3], closed.strftime('%H:%M:%S.%f')[:-3],

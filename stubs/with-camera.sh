@@ -3,7 +3,7 @@
 # (modemlines.c) preloaded, and stops the camera when the command ends.
 here=$(cd "$(dirname "$0")" && pwd)
 gcc -shared -fPIC -O2 -o "$here/modemlines.so" "$here/modemlines.c" -ldl || exit 1
-export CAMERA_PORT="${CAMERA_PORT:-/dev/ttyUSB0}"
+export CAMERA_PORT="${CAMERA_PORT:-/dev/ttyUSB0}" CAMERA_LOG="${CAMERA_LOG:-/tmp/camera.log}"
 rm -f "$CAMERA_PORT"
 python3 "$here/camera.py" &
 camera=$!

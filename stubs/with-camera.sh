@@ -8,5 +8,6 @@ rm -f "$CAMERA_PORT"
 python3 "$here/camera.py" &
 camera=$!
 trap 'kill $camera' EXIT
+trap 'exit 1' INT TERM HUP
 while [ ! -e "$CAMERA_PORT" ]; do sleep 0.1; done
 LD_PRELOAD="$here/modemlines.so" "$@"

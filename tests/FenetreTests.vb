@@ -131,13 +131,13 @@ Public Class FenetreTests
     <Theory>
     <InlineData("500", "1000", "1000")>
     <InlineData("20000", "10000", "10000")>
-    <InlineData("abc", "1000", Nothing)>
+    <InlineData("abc", "1000", "3000")>
     Public Sub MirrorWait_IsClampedAndNonNumericTextResetsTheBox(saisie As String, affiche As String, enregistre As String)
         Demarrer(Camera, miroir:=True)
-        Dim avant = Registry.GetValue(Cle, "Attente miroir", Nothing)
+        Attente("3000")
 
         Assert.Equal(affiche, Attente(saisie))
-        Assert.Equal(If(enregistre, avant), Registry.GetValue(Cle, "Attente miroir", Nothing))
+        Assert.Equal(enregistre, Registry.GetValue(Cle, "Attente miroir", Nothing))
     End Sub
 
     <Fact>

@@ -69,7 +69,7 @@ Public Class FenetreTests
         ' Empty and non-numeric counts are 0: their rows take no frame.
         Ligne(2, "abc", "300", "Millisecondes", "0")
         Ligne(3, "", "300", "Millisecondes", "0")
-        Ligne(4, "0", "0", "Secondes", "0")
+        Vider(4)
 
         Sur(Sub() fenetre.Start.PerformClick())
         Attendre(Function() Invites().Any())
@@ -89,8 +89,7 @@ Public Class FenetreTests
         Demarrer(Camera)
         Ligne(1, "1", "300", "Millisecondes", "100", darks:="1")
         Ligne(2, "1", "300", "Millisecondes", "100", darks:="1")
-        Ligne(3, "0", "0", "Secondes", "0")
-        Ligne(4, "0", "0", "Secondes", "0")
+        Vider(3)
         Sur(Sub() fenetre.CheckGroupDark.Checked = grouper)
 
         Sur(Sub() fenetre.Start.PerformClick())
@@ -116,9 +115,7 @@ Public Class FenetreTests
         Sur(Sub() fenetre.CheckMiroir.Checked = True)
         Assert.Equal("2000", Attente("2000"))
         Ligne(1, "1", "300", "Millisecondes", "0")
-        Ligne(2, "0", "0", "Secondes", "0")
-        Ligne(3, "0", "0", "Secondes", "0")
-        Ligne(4, "0", "0", "Secondes", "0")
+        Vider(2)
 
         Sur(Sub() fenetre.Start.PerformClick())
         Deroulement()
@@ -144,9 +141,7 @@ Public Class FenetreTests
     Public Sub Stop_CutsTheExposureUnlocksTheFormAndTheNextStartRunsAnew()
         Demarrer(Camera)
         Ligne(1, "1", "5", "Secondes", "0")
-        Ligne(2, "0", "0", "Secondes", "0")
-        Ligne(3, "0", "0", "Secondes", "0")
-        Ligne(4, "0", "0", "Secondes", "0")
+        Vider(2)
         Sur(Sub() fenetre.Start.PerformClick())
         Attendre(Function() Invites().Any())
         Repondre(Invites().First())
@@ -161,7 +156,8 @@ Public Class FenetreTests
         Ligne(1, "1", "300", "Millisecondes", "0")
         Sur(Sub() fenetre.Start.PerformClick())
         Assert.Equal("Poses IMAGE|IM1 1 / 1", Deroulement())
-        Assert.InRange(Poses().Last()(1) - Poses().Last()(0), 300 - Marge, 300 + Marge)
+        Dim relancee = Poses().Last()
+        Assert.InRange(relancee(1) - relancee(0), 300 - Marge, 300 + Marge)
     End Sub
 
     <Fact>
@@ -230,6 +226,13 @@ Public Class FenetreTests
                 fenetre.GroupPoses.Controls("S1_Intervalle" & rang).Text = intervalle
                 fenetre.GroupPoses.Controls("S1_Darks" & rang).Text = darks
             End Sub)
+    End Sub
+
+    ' Empties the rows from this one on, with no interval, so that they cost no time.
+    Private Sub Vider(premier As Integer)
+        For rang = premier To 4
+            Ligne(rang, "0", "0", "Secondes", "0")
+        Next
     End Sub
 
     ' Types the mirror wait and leaves the box, as a user does; returns what the box then shows.

@@ -305,9 +305,12 @@ Public Class Fenetre
             If m_Shooter And blnModeatente = False Then
 
 
-                PoseEnCours.Visible = True
-                Start.Enabled = False
-                Start.Refresh()
+                ' Shoot runs on its own thread, so the controls are changed through the form's thread.
+                Me.Invoke(New MethodInvoker(Sub()
+                                                PoseEnCours.Visible = True
+                                                Start.Enabled = False
+                                                Start.Refresh()
+                                            End Sub))
 
                 ' Réaffectation des variables dans des locales
                 blnmiroir = m_miroir
@@ -339,9 +342,11 @@ Public Class Fenetre
 
                             ' Lancement des poses Images
                             For i As Integer = 1 To n
-                                PoseEnCours.Text = "IM" & (k + 1).ToString & " " & i.ToString & " / " & n.ToString
-                                PoseEnCours.Refresh()
-                                Informations.Text = n.ToString & " / " & duree.ToString & " / " & intervalle.ToString
+                                Me.Invoke(New MethodInvoker(Sub()
+                                                                PoseEnCours.Text = "IM" & (k + 1).ToString & " " & i.ToString & " / " & n.ToString
+                                                                PoseEnCours.Refresh()
+                                                                Informations.Text = n.ToString & " / " & duree.ToString & " / " & intervalle.ToString
+                                                            End Sub))
 
 
                                 ' With the mirror option, a 500 ms pulse comes first, then an
@@ -375,8 +380,10 @@ Public Class Fenetre
 
                                 For i As Integer = 1 To dark
 
-                                    PoseEnCours.Text = "DK" & (k + 1).ToString & " " & i.ToString & " / " & dark.ToString
-                                    PoseEnCours.Refresh()
+                                    Me.Invoke(New MethodInvoker(Sub()
+                                                                    PoseEnCours.Text = "DK" & (k + 1).ToString & " " & i.ToString & " / " & dark.ToString
+                                                                    PoseEnCours.Refresh()
+                                                                End Sub))
 
                                     If blnmiroir Then
                                         OpenPort()
@@ -420,8 +427,10 @@ Public Class Fenetre
 
                             For i As Integer = 1 To dark
 
-                                PoseEnCours.Text = "DK" & (k + 1).ToString & " " & i.ToString & " / " & dark.ToString
-                                PoseEnCours.Refresh()
+                                Me.Invoke(New MethodInvoker(Sub()
+                                                                PoseEnCours.Text = "DK" & (k + 1).ToString & " " & i.ToString & " / " & dark.ToString
+                                                                PoseEnCours.Refresh()
+                                                            End Sub))
 
                                 If blnmiroir Then
                                     OpenPort()
@@ -452,7 +461,7 @@ Public Class Fenetre
                     ' wait is a fixed 500 ms, not attentemiroir.
                     For i As Integer = 1 To m_nboffset
 
-                        PoseEnCours.Text = "OF " & i.ToString & " / " & m_nboffset.ToString
+                        Me.Invoke(New MethodInvoker(Sub() PoseEnCours.Text = "OF " & i.ToString & " / " & m_nboffset.ToString))
 
                         If blnmiroir Then
                             OpenPort()
@@ -478,7 +487,7 @@ Public Class Fenetre
                     ' camera.
                     For i As Integer = 1 To m_nbflat
 
-                        PoseEnCours.Text = "FL " & i.ToString & " / " & m_nbflat.ToString
+                        Me.Invoke(New MethodInvoker(Sub() PoseEnCours.Text = "FL " & i.ToString & " / " & m_nbflat.ToString))
 
                         If blnmiroir Then
                             OpenPort()
@@ -500,15 +509,17 @@ Public Class Fenetre
                 m_Shooter = False
                 ' After the run the loop goes back to polling m_Shooter, so the next Start begins
                 ' immediately.
-                Start.Enabled = True
-                Arreter.Enabled = False
-                ComboPortCOM.Enabled = True
-                GroupPoses.Enabled = True
-                PoseEnCours.Text = ""
-                PoseEnCours.Visible = False
+                Me.Invoke(New MethodInvoker(Sub()
+                                                Start.Enabled = True
+                                                Arreter.Enabled = False
+                                                ComboPortCOM.Enabled = True
+                                                GroupPoses.Enabled = True
+                                                PoseEnCours.Text = ""
+                                                PoseEnCours.Visible = False
 
 
-                Informations.Text = "Informations"
+                                                Informations.Text = "Informations"
+                                            End Sub))
 
 
             Else

@@ -70,6 +70,14 @@ Public Class FenetreTests
         Ligne(2, "abc", "300", "Millisecondes", "0")
         Ligne(3, "", "300", "Millisecondes", "0")
         Vider(4)
+        ' Notes a change of the controls that the run makes from another thread than the window's.
+        Dim horsFenetre = False
+        Dim noter As EventHandler = Sub() horsFenetre = horsFenetre OrElse fenetre.InvokeRequired
+        Sur(Sub()
+                AddHandler fenetre.PoseEnCours.TextChanged, noter
+                AddHandler fenetre.PoseEnCours.VisibleChanged, noter
+                AddHandler fenetre.Start.EnabledChanged, noter
+            End Sub)
 
         Sur(Sub() fenetre.Start.PerformClick())
         Attendre(Function() Invites().Any())
@@ -79,6 +87,7 @@ Public Class FenetreTests
         Assert.Equal("IM1 1 / 2|IM1 2 / 2", Deroulement())
 
         Assert.True(Lire(Function() fenetre.Start.Enabled AndAlso fenetre.GroupPoses.Enabled AndAlso fenetre.ComboPortCOM.Enabled))
+        Assert.False(horsFenetre)
         Durees(300, 300)
     End Sub
 
